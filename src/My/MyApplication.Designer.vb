@@ -13,7 +13,7 @@ Namespace My
         
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()>  _
         Protected Overrides Sub OnCreateMainForm()
-            Me.MainForm = Global.show_desk.Main_form
+            Me.MainForm = Global.show_desktop.StartForm
         End Sub
     End Class
 End Namespace

@@ -52,7 +52,7 @@ Public Class Aero_Button
     Const VK_SHIFT As Integer = &H10 'SHIFT key
 
     'Minimize and show windows
-    Private Declare Auto Function FindWindow Lib "user32.dll" (ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
+    Private Declare Auto Function FindWindow Lib "user32.dll" (<MarshalAs(UnmanagedType.LPTStr)> ByVal lpClassName As String, <MarshalAs(UnmanagedType.LPTStr)> ByVal lpWindowName As String) As IntPtr
     Public Declare Auto Function SetParent Lib "user32.dll" (ByVal hWndChild As IntPtr, ByVal hWndNewParent As IntPtr) As IntPtr
     ''' <summary>
     ''' Each synthesized key down must be matched by a KEYEVENTF_KEYUP call, released in reverse

@@ -189,6 +189,25 @@ Public Class ShowDesktopButton
         peekDesk.Checked = Settings.EnablePeek
     End Sub
 
+    'Size and place the button at the far end of the taskbar, then draw its three states
+    Public Sub UpdateButton()
+        TaskBarEdge = TaskbarManager.GetTaskBarPos()
+        ' TaskBarRECT holds the RECT edges: X is left, Y top, Width right and Height bottom.
+        If TaskBarEdge = 0 Or TaskBarEdge = 2 Then
+            MySize = New Size(TaskBarRECT.Width - TaskBarRECT.X, Settings.ButtonWidth)
+            MyLocation = New Point(TaskBarRECT.X, TaskBarRECT.Height - Settings.ButtonWidth)
+        Else
+            MySize = New Size(Settings.ButtonWidth, TaskBarRECT.Height - TaskBarRECT.Y)
+            MyLocation = New Point(TaskBarRECT.Width - Settings.ButtonWidth, TaskBarRECT.Y)
+        End If
+        Me.Size = MySize
+        Me.Location = MyLocation
+        InactiveImage = DrawButton(MySize.Width, MySize.Height, 0)
+        MouseoverImage = DrawButton(MySize.Width, MySize.Height, 15)
+        PressedImage = DrawButton(MySize.Width, MySize.Height, 30)
+        SetButtonImage(InactiveImage, Settings.ButtonOpacity)
+    End Sub
+
     'Draw button
     Public Function DrawButton(ByVal wdth As Integer, ByVal hght As Integer, ByVal mode As Integer) As Bitmap
         Dim Bmp As Bitmap
@@ -345,7 +364,7 @@ Public Class ShowDesktopButton
     End Sub
 
     Private Sub openAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles openAbout.Click
-        AboutForm.Show()
+        show_desk.About_us.Show()
     End Sub
 
     Private Sub exitMe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles exitMe.Click
