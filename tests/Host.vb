@@ -139,4 +139,13 @@ Public Class Host
         timer.Stop()
         Return text
     End Function
+    ''' <summary>Raises a control's event the way Windows Forms does, through its On... method.</summary>
+    Public Shared Sub Raise(ByVal target As Object, ByVal method As String, ByVal args As EventArgs)
+        target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {args.GetType()}, Nothing).Invoke(target, New Object() {args})
+    End Sub
+
+    ''' <summary>A window handle as the stand-in prints it.</summary>
+    Public Shared Function Hwnd(ByVal window As IWin32Window) As String
+        Return (window.Handle.ToInt64() And &HFFFFFFFFL).ToString()
+    End Function
 End Class

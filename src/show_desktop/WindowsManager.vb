@@ -120,9 +120,9 @@ Public Class WindowsManager
         Return (GetWindowLong(hwnd, -16) And &H40000000L) = &H40000000L
     End Function
     Public Shared Sub ToggleDesktop()
-        Dim shellGuid = New Guid("13709620-C279-11CE-A49E-444553540000")
-        ' The shell object is late-bound, so ToggleDesktop is resolved at run time.
-        Dim shellApp As Object = Activator.CreateInstance(Type.GetTypeFromCLSID(shellGuid))
+        ' The ProgID names the shell's CLSID 13709620-C279-11CE-A49E-444553540000. The shell
+        ' object is late-bound, so ToggleDesktop is resolved at run time.
+        Dim shellApp As Object = CreateObject("Shell.Application")
         shellApp.ToggleDesktop()
     End Sub
     ''' <summary>

@@ -223,6 +223,17 @@ int ShowWindow(intptr_t hwnd, int cmd)
     return was;
 }
 
+/* Moves a window and, as on Windows, its children with it. */
+static void shift(Window *w, int dx, int dy)
+{
+    w->rc.left += dx;
+    w->rc.right += dx;
+    w->rc.top += dy;
+    w->rc.bottom += dy;
+    for (int i = 0; i < count; i++)
+        if (windows[i].parent == w->handle) shift(&windows[i], dx, dy);
+}
+
 /* A child's position is relative to its parent, as on Windows. */
 int SetWindowPos(intptr_t hwnd, intptr_t after, int x, int y, int cx, int cy, unsigned flags)
 {
@@ -236,13 +247,8 @@ int SetWindowPos(intptr_t hwnd, intptr_t after, int x, int y, int cx, int cy, un
         w->rc.right = w->rc.left + cx;
         w->rc.bottom = w->rc.top + cy;
     }
-    if (!(flags & SWP_NOMOVE)) {
-        int width = w->rc.right - w->rc.left, height = w->rc.bottom - w->rc.top;
-        w->rc.left = x + (p ? p->rc.left : 0);
-        w->rc.top = y + (p ? p->rc.top : 0);
-        w->rc.right = w->rc.left + width;
-        w->rc.bottom = w->rc.top + height;
-    }
+    if (!(flags & SWP_NOMOVE))
+        shift(w, x + (p ? p->rc.left : 0) - w->rc.left, y + (p ? p->rc.top : 0) - w->rc.top);
     return 1;
 }
 
