@@ -119,14 +119,14 @@ Public Class Host
         Next
     End Sub
 
-    ''' <summary>Closes the next message box that opens within the time, and returns its text.</summary>
+    ''' <summary>Runs action, closes the message box it opens, and returns the box's title.</summary>
     Public Shared Function AnswerMessageBox(ByVal action As Action) As String
         Dim text As String = Nothing
         Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
                                        If f.GetType().Name = "MessageBoxForm" Then
-                                           text = String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)) & " " & f.Text
+                                           text = f.Text
                                            timer.Stop()
                                            f.Close()
                                            Exit For

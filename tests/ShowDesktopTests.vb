@@ -262,4 +262,93 @@ Public Class ShowDesktopTests
                      Assert.DoesNotContain(Host.Calls("UpdateLayeredWindow"), Function(c) c.EndsWith(" 400 300 255"))
                  End Sub)
     End Sub
+
+    <Fact>
+    Public Sub BackgroundCheckHidesTheButtonBehindAFullScreenWindowAndShowsItAfter()
+        Host.Run(Sub()
+                     Start()
+                     Host.UseDesktop(Host.ExampleWith("foreground 400", "400 0 Game 0 0 1024 768 0x10000000 0 Game"))
+                     Host.Pump(0.7)
+                     Assert.False(Button().Visible)
+                     Host.UseDesktop(Nothing)
+                     Host.Pump(0.7)
+                     Assert.True(Button().Visible)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FullScreenTestSparesTheDesktopTaskbarWorkerAndPeekWindows()
+        Host.Run(Sub()
+                     Start()
+                     Dim cases = {(Front:="200", Line:="", Shown:=True),
+                                  (Front:="100", Line:="100 0 Shell_TrayWnd 0 0 1024 768 0x10000000 0x80 -", Shown:=True),
+                                  (Front:="400", Line:="400 0 Game 0 0 1024 768 0x10000000 0 Game", Shown:=False),
+                                  (Front:="401", Line:="401 0 WorkerW 0 0 1024 768 0x10000000 0 -", Shown:=True),
+                                  (Front:="400", Line:="400 0 Game 0 0 1024 768 0x10000000 0 Game", Shown:=False),
+                                  (Front:="402", Line:="402 0 LivePreview 0 0 1024 768 0x10000000 0 -", Shown:=True),
+                                  (Front:="400", Line:="400 0 Game 0 0 1024 768 0x10000000 0 Game", Shown:=False),
+                                  (Front:="301", Line:="", Shown:=True)}
+                     For Each c In cases
+                         Host.UseDesktop(Host.ExampleWith("foreground " & c.Front, c.Line))
+                         Host.Pump(0.6)
+                         Assert.Equal(c.Shown, Button().Visible)
+                     Next
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BackgroundCheckPlacesTheButtonAgainWhenTheTaskbarMoves()
+        Host.Run(Sub()
+                     Start()
+                     Host.UseDesktop(Host.ExampleWith("100 0 Shell_TrayWnd 0 0 1024 40 0x10000000 0x80 -", "103 100 TrayNotifyWnd 880 0 1024 40 0x50000000 0 -"))
+                     Host.Pump(0.7)
+                     Assert.Equal(New Rectangle(1009, 0, 15, 40), Button().Bounds)
+                     Host.UseDesktop(Host.ExampleWith("100 0 Shell_TrayWnd 0 0 60 768 0x10000000 0x80 -", "103 100 TrayNotifyWnd 0 600 60 768 0x50000000 0 -"))
+                     Host.Pump(0.7)
+                     Assert.Equal(New Rectangle(0, 753, 60, 15), Button().Bounds)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MoveClockKeepsTheTrayClearOfTheButtonAndExitPutsItBack()
+        Host.Run(Sub()
+                     Start(Sub() Settings.MoveClock = True)
+                     ' The clock ends where the button starts: the rebar shrinks and the tray moves by 10.
+                     Assert.Equal({"102 0 0 0 822 40 18", "103 0 870 0 144 40 16"}, Host.Calls("SetWindowPos").Where(Function(c) c.StartsWith("102 ") Or c.StartsWith("103 ")))
+                     Host.Pump(1.2)
+                     Assert.Equal(2, Host.Calls("SetWindowPos").Count(Function(c) c.StartsWith("102 ") Or c.StartsWith("103 ")))
+                     Assert.Equal(New Rectangle(870, 728, 1014, 768), Rect(103))
+                     Button().exitMe.PerformClick()
+                     Assert.Contains("102 0 0 0 832 40 18", Host.Calls("SetWindowPos"))
+                     Assert.Equal(New Rectangle(880, 728, 1024, 768), Rect(103))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MoveSysTrayShiftsOnlyWhenTheClockIsWithinFivePixelsOfTheButton()
+        Host.Run(Sub()
+                     Dim cases = {(ClockEnd:=1004, Moves:=New String() {}),
+                                  (ClockEnd:=1006, Moves:={"102 0 0 0 825 40 18", "103 0 873 0 144 40 16"})}
+                     For Each c In cases
+                         Host.UseDesktop(Host.ExampleWith("104 103 TrayClockWClass 950 728 " & c.ClockEnd & " 768 0x50000000 0 -"))
+                         Start(Sub() Settings.MoveClock = True)
+                         Assert.Equal(c.Moves, Host.Calls("SetWindowPos").Where(Function(s) s.StartsWith("102 ") Or s.StartsWith("103 ")))
+                         File.WriteAllText(Host.LogPath, "")
+                     Next
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OpenWindowsLeaveOutExcludedHiddenMinimizedChildAndEmptyWindows()
+        Host.Run(Sub()
+                     Host.UseDesktop(Host.ExampleWith("400 0 Hidden 10 10 50 50 0x00000000 0 Hidden",
+                                                      "401 0 Styled 10 10 50 50 0x50000000 0 Child",
+                                                      "402 0 Empty 10 10 10 10 0x10000000 0 Empty"))
+                     Start()
+                     Dim open = WindowsManager.ReturnOpenWindows()
+                     Assert.Equal({"Notes - Notepad", "Documents", "Tools"}, open.Select(Function(w) w.Name))
+                     Assert.Equal(New Rectangle(100, 100, 600, 400), open(0).Rect)
+                     Assert.True(open(0).IsForeGroundWindow And open(1).IsMaximized And open(2).IsToolWindow)
+                 End Sub)
+    End Sub
 End Class
