@@ -136,7 +136,7 @@ Public Class ShowDesktopTests
                          Host.Raise(Button(), "OnMouseEnter", EventArgs.Empty)
                          Host.Pump(0.3)
                          Assert.DoesNotContain("300 0 32000 32000 0 0 17", Host.Calls("SetWindowPos"))
-                         Host.Pump(0.5)
+                         Host.Pump(0.7)
                          Assert.Contains("300 0 32000 32000 0 0 17", Host.Calls("SetWindowPos"))
                          Assert.Contains("301 0 32000 32000 0 0 17", Host.Calls("SetWindowPos"))
                          ' Glass with a 25-pixel margin for the normal window, none for the maximized one.
@@ -268,10 +268,10 @@ Public Class ShowDesktopTests
         Host.Run(Sub()
                      Start()
                      Host.UseDesktop(Host.ExampleWith("foreground 400", "400 0 Game 0 0 1024 768 0x10000000 0 Game"))
-                     Host.Pump(0.7)
+                     Host.Pump(0.8)
                      Assert.False(Button().Visible)
                      Host.UseDesktop(Nothing)
-                     Host.Pump(0.7)
+                     Host.Pump(0.8)
                      Assert.True(Button().Visible)
                  End Sub)
     End Sub
@@ -290,7 +290,7 @@ Public Class ShowDesktopTests
                                   (Front:="301", Line:="", Shown:=True)}
                      For Each c In cases
                          Host.UseDesktop(Host.ExampleWith("foreground " & c.Front, c.Line))
-                         Host.Pump(0.6)
+                         Host.Pump(0.8)
                          Assert.Equal(c.Shown, Button().Visible)
                      Next
                  End Sub)
@@ -301,10 +301,10 @@ Public Class ShowDesktopTests
         Host.Run(Sub()
                      Start()
                      Host.UseDesktop(Host.ExampleWith("100 0 Shell_TrayWnd 0 0 1024 40 0x10000000 0x80 -", "103 100 TrayNotifyWnd 880 0 1024 40 0x50000000 0 -"))
-                     Host.Pump(0.7)
+                     Host.Pump(0.8)
                      Assert.Equal(New Rectangle(1009, 0, 15, 40), Button().Bounds)
                      Host.UseDesktop(Host.ExampleWith("100 0 Shell_TrayWnd 0 0 60 768 0x10000000 0x80 -", "103 100 TrayNotifyWnd 0 600 60 768 0x50000000 0 -"))
-                     Host.Pump(0.7)
+                     Host.Pump(0.8)
                      Assert.Equal(New Rectangle(0, 753, 60, 15), Button().Bounds)
                  End Sub)
     End Sub

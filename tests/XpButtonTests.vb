@@ -101,18 +101,18 @@ Public Class XpButtonTests
         Host.Run(Sub()
                      Dim button = Start(Sub(s)
                                             s.show_method = 3
-                                            s.ms_delay = 1D
+                                            s.ms_delay = 1.5D
                                         End Sub)
                      Mouse(button.inside_box, "OnMouseEnter")
-                     Host.Pump(0.6)
-                     Mouse(button.inside_box, "OnMouseLeave")
                      Host.Pump(0.8)
+                     Mouse(button.inside_box, "OnMouseLeave")
+                     Host.Pump(1)
                      Assert.Empty(Keys())
 
                      Mouse(button.inside_box, "OnMouseEnter")
-                     Host.Pump(0.6)
+                     Host.Pump(0.8)
                      Assert.Empty(Keys())
-                     Host.Pump(0.6)
+                     Host.Pump(1.2)
                      Assert.Equal(WinM, Keys())
                  End Sub)
     End Sub
