@@ -98,9 +98,10 @@ Partial Public Class ShowDesktopTests
                      Start(Sub() Settings.MinimizeMethod = 2)
                      OpenOptions().ExclusionBtn.PerformClick()
                      Dim manager As ExclusionManager = Forms().ExclusionManager
+                     Dim compact = manager.Height
                      manager.AddButton.PerformClick()
-                     Assert.Equal({"Notes - Notepad", "Documents", "Tools"}, manager.OpenWindowsViewer.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
-                     manager.OpenWindowsViewer.Items(0).Selected = True
+                     Assert.Equal({"Tools", "Documents", "Notes - Notepad"}, manager.OpenWindowsViewer.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                     manager.OpenWindowsViewer.Items(2).Selected = True
                      Assert.Equal({"Notes - Notepad", "Notepad"}, {manager.WindowTitleBox.Text, manager.WindowClassnameBox.Text})
 
                      For Each name In {"***Enter Name Here***", ""}
@@ -114,12 +115,19 @@ Partial Public Class ShowDesktopTests
                      Assert.Equal({"My notes", "Notepad"}, Settings.ExclusionList.Last())
                      Assert.Equal(8, manager.ExcludedWindowsViewer.Items.Count)
                      manager.RefreshButton.PerformClick()
-                     Assert.Equal({"Documents", "Tools"}, manager.OpenWindowsViewer.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                     Assert.Equal({"Tools", "Documents"}, manager.OpenWindowsViewer.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
                      manager.DoneButton.PerformClick()
 
                      Click(OnButton())
                      Assert.Equal({"301 7"}, Host.Calls("ShowWindow").Where(Function(c) c.EndsWith(" 7")))
                      Click(OnButton())
+
+                     ' Done while the form is still growing brings it back to the compact height.
+                     Host.Pump(0.6)
+                     manager.AddButton.PerformClick()
+                     manager.DoneButton.PerformClick()
+                     Host.Pump(0.6)
+                     Assert.Equal(compact, manager.Height)
                  End Sub)
     End Sub
 

@@ -76,10 +76,10 @@ Public Class ShowDesktopTests
                      Start(Sub() Settings.MinimizeMethod = 2)
                      Click(OnButton())
                      ' The tool window 302, the minimized 303 and the excluded ROCKETDOCK 304 stay.
-                     Assert.Equal({"300 7", "301 7"}, Host.Calls("ShowWindow").Where(Function(c) c.EndsWith(" 7")))
+                     Assert.Equal({"301 7", "300 7"}, Host.Calls("ShowWindow").Where(Function(c) c.EndsWith(" 7")))
                      Assert.True(IsIconic(New IntPtr(300)) And IsIconic(New IntPtr(301)))
                      Click(OnButton())
-                     Assert.Equal({"300 4", "301 4"}, Host.Calls("ShowWindow").Where(Function(c) c.EndsWith(" 4")))
+                     Assert.Equal({"301 4", "300 4"}, Host.Calls("ShowWindow").Where(Function(c) c.EndsWith(" 4")))
                      Assert.False(IsIconic(New IntPtr(300)) Or IsIconic(New IntPtr(301)))
                  End Sub)
     End Sub
@@ -273,6 +273,9 @@ Public Class ShowDesktopTests
                      Host.UseDesktop(Nothing)
                      Host.Pump(0.8)
                      Assert.True(Button().Visible)
+                     ' The check asks for the top-level window under the button; under no window it gets none.
+                     Assert.Equal(New IntPtr(100), WindowsManager.WindowAtPoint(New Point(1010, 740)))
+                     Assert.Equal(IntPtr.Zero, WindowsManager.WindowAtPoint(New Point(1024, 768)))
                  End Sub)
     End Sub
 
@@ -346,9 +349,10 @@ Public Class ShowDesktopTests
                                                       "402 0 Empty 10 10 10 10 0x10000000 0 Empty"))
                      Start()
                      Dim open = WindowsManager.ReturnOpenWindows()
-                     Assert.Equal({"Notes - Notepad", "Documents", "Tools"}, open.Select(Function(w) w.Name))
-                     Assert.Equal(New Rectangle(100, 100, 600, 400), open(0).Rect)
-                     Assert.True(open(0).IsForeGroundWindow And open(1).IsMaximized And open(2).IsToolWindow)
+                     ' Bottom-most first, the reverse of the Z order.
+                     Assert.Equal({"Tools", "Documents", "Notes - Notepad"}, open.Select(Function(w) w.Name))
+                     Assert.Equal(New Rectangle(100, 100, 600, 400), open(2).Rect)
+                     Assert.True(open(2).IsForeGroundWindow And open(1).IsMaximized And open(0).IsToolWindow)
                  End Sub)
     End Sub
 End Class

@@ -40,6 +40,7 @@ Public Class ExclusionManager
         MainPanel.Enabled = False
         ExcludedWindowsViewer.ForeColor = SystemColors.ControlDark
         OpenWindowsViewer.ForeColor = SystemColors.WindowText
+        ExtendedSizeFlag = False
 
         'Let Resize Timer do the work from here
         ResizeTimer.Enabled = True
@@ -53,6 +54,7 @@ Public Class ExclusionManager
         AddPanel.Enabled = False
         ExcludedWindowsViewer.ForeColor = SystemColors.WindowText
         OpenWindowsViewer.ForeColor = SystemColors.ControlDark
+        ExtendedSizeFlag = True
 
         'Let Resize Timer do the work from here
         ResizeTimer.Enabled = True
@@ -63,10 +65,10 @@ Public Class ExclusionManager
         'Slowly resizes the window until finished.
 
         If ExtendedSizeFlag = True Then
-            ' ExtendedSizeFlag decides the direction, not which of expandWindow or collapseWindow
-            ' started the timer. The form shrinks 50 px per tick and snaps to the compact height
-            ' on the last step. At 120 DPI, the compact height is 235 * 1.25 = 293.75, which CInt
-            ' rounds to 294.
+            ' collapseWindow sets ExtendedSizeFlag and expandWindow clears it, so the direction
+            ' follows the last of the two, even mid-animation. The form shrinks 50 px per tick and
+            ' snaps to the compact height on the last step. At 120 DPI, the compact height is
+            ' 235 * 1.25 = 293.75, which CInt rounds to 294.
             If Me.Height - (235.0 * (ScreenDpiY / 96.0)) > 50 Then
                 Me.Height -= 50
             Else 'Form is done being resized, set flags and turn off timer.
@@ -149,7 +151,9 @@ Public Class ExclusionManager
         Dim ImageIcons As New ImageList
         ImageIcons.ColorDepth = ColorDepth.Depth32Bit
         ImageIcons.ImageSize = New Size(16, 16)
+        Dim OldIcons As ImageList = OpenWindowsViewer.SmallImageList
         OpenWindowsViewer.SmallImageList = ImageIcons
+        If Not IsNothing(OldIcons) Then OldIcons.Dispose()
         OpenWindowsViewer.SmallImageList.ColorDepth = ColorDepth.Depth32Bit
 
         'Get current open windows

@@ -9,6 +9,9 @@ Partial Class GlassWindow
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
+            If disposing AndAlso glassImage IsNot Nothing Then
+                glassImage.Dispose()
+            End If
         Finally
             MyBase.Dispose(disposing)
         End Try

@@ -206,8 +206,11 @@ Public Class GlassWindow
         ' Virtual-screen pixels per Stripes pixel. Example: two 1920x1080 monitors side by side
         ' span 3840x1080. With a 1920x540 Stripes both ratios are 2, so a window at (1000,200)
         ' sized 800x600 reads source (500,100,400,300).
-        screenWidthRatio = VirtualScreen.Width / My.Resources.Stripes.Width
-        screenHeightRatio = VirtualScreen.Height / My.Resources.Stripes.Height
+        ' Each read of a resource property makes a new bitmap, so Stripes is read once and
+        ' disposed after drawing.
+        Dim stripes As Bitmap = My.Resources.Stripes
+        screenWidthRatio = VirtualScreen.Width / stripes.Width
+        screenHeightRatio = VirtualScreen.Height / stripes.Height
 
         glassImage = New Bitmap(linkedWindow.Rect.Width + 50, linkedWindow.Rect.Height + 50)
 
@@ -226,7 +229,7 @@ Public Class GlassWindow
         ' Stripes fill the area inside the 25 px margin, which is the window's own rect.
         Dim destination As Rectangle = New Rectangle(50 * 0.5, 50 * 0.5, glassImage.Width - 50, glassImage.Height - 50)
 
-        g.DrawImage(My.Resources.Stripes, destination, source, GraphicsUnit.Pixel)
+        g.DrawImage(stripes, destination, source, GraphicsUnit.Pixel)
 
         ' The frame is cut from the box image as 27 px corners at 0 and 37, with one-pixel strips
         ' at 27 stretched along each edge, so the box image must be at least 64x64. The 27 px
@@ -271,6 +274,8 @@ Public Class GlassWindow
 
         g.DrawImage(windowImage, destTop, sourceTop, GraphicsUnit.Pixel)
         g.Dispose()
+        windowImage.Dispose()
+        stripes.Dispose()
     End Sub
     ''' <summary>
     ''' Maximized windows fill their rect, so only the matching stripes are drawn, with no frame or
@@ -290,8 +295,9 @@ Public Class GlassWindow
             VirtualScreen.Width = Math.Max(VirtualScreen.Width, (currentScreen.Bounds.Width + currentScreen.Bounds.X) - VirtualScreen.X)
             VirtualScreen.Height = Math.Max(VirtualScreen.Height, (currentScreen.Bounds.Height + currentScreen.Bounds.Y) - VirtualScreen.Y)
         Next
-        screenWidthRatio = VirtualScreen.Width / My.Resources.Stripes.Width
-        screenHeightRatio = VirtualScreen.Height / My.Resources.Stripes.Height
+        Dim stripes As Bitmap = My.Resources.Stripes
+        screenWidthRatio = VirtualScreen.Width / stripes.Width
+        screenHeightRatio = VirtualScreen.Height / stripes.Height
 
         glassImage = New Bitmap(linkedWindow.Rect.Width, linkedWindow.Rect.Height)
         Dim g As Graphics = Graphics.FromImage(glassImage)
@@ -300,8 +306,9 @@ Public Class GlassWindow
         Dim source As Rectangle = New Rectangle((linkedWindow.Rect.Location.X - VirtualScreen.X) / screenWidthRatio, (linkedWindow.Rect.Location.Y - VirtualScreen.Y) / screenHeightRatio, linkedWindow.Rect.Width / screenWidthRatio, linkedWindow.Rect.Height / screenHeightRatio)
 
         Dim destination As Rectangle = New Rectangle(0, 0, linkedWindow.Rect.Width, linkedWindow.Rect.Height)
-        g.DrawImage(My.Resources.Stripes, destination, source, GraphicsUnit.Pixel)
+        g.DrawImage(stripes, destination, source, GraphicsUnit.Pixel)
         g.Dispose()
+        stripes.Dispose()
 
     End Sub
     Private Sub immediatelyPeek()

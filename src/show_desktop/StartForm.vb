@@ -50,7 +50,7 @@ Public Class StartForm
 
     'Reduce memory usage
     <DllImport("kernel32.dll", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Public Shared Function SetProcessWorkingSetSize(ByVal process As IntPtr, ByVal minimumWorkingSetSize As Integer, ByVal maximumWorkingSetSize As Integer) As Integer
+    Public Shared Function SetProcessWorkingSetSize(ByVal process As IntPtr, ByVal minimumWorkingSetSize As IntPtr, ByVal maximumWorkingSetSize As IntPtr) As Integer
     End Function
     'get foreground window
     <DllImport("user32.dll", SetLastError:=True)> _
@@ -158,12 +158,16 @@ Private Shared Function GetForegroundWindow() As IntPtr
             If Environment.OSVersion.Platform = PlatformID.Win32NT Then
                 ' Passing -1 for both sizes asks Windows to page out as much of the working set as
                 ' it can. Pages fault back in on use.
-                SetProcessWorkingSetSize(Process.GetCurrentProcess().Handle, -1, -1)
+                Using CurrentProc As Process = Process.GetCurrentProcess()
+                    SetProcessWorkingSetSize(CurrentProc.Handle, New IntPtr(-1), New IntPtr(-1))
+                End Using
                 ' Processes named deskbtn are trimmed too. Opening another process's handle can
                 ' throw, and the empty Catch swallows that so the timer keeps running.
                 Dim myProcs() As Process = Process.GetProcessesByName("deskbtn")
                 For Each myProc As Process In myProcs
-                    SetProcessWorkingSetSize(myProc.Handle, -1, -1)
+                    Using myProc
+                        SetProcessWorkingSetSize(myProc.Handle, New IntPtr(-1), New IntPtr(-1))
+                    End Using
                 Next
             End If
         Catch ex As Exception

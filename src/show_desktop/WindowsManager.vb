@@ -77,7 +77,7 @@ Public Class WindowsManager
     Public Shared Function ReturnOpenWindows() As VirtualWindow()
         returnArray = New VirtualWindow() {}
         EnumWindows(AddressOf EnumWinProc, -1)
-        returnArray.Reverse()
+        Array.Reverse(returnArray)
         Return returnArray
     End Function
     ''' <summary>
@@ -164,10 +164,11 @@ Public Class WindowsManager
     End Function
     ''' <summary>
     ''' Climbs the GetParent chain until it reaches a window with no parent, so WindowAtPoint
-    ''' returns the top-level window, not the control under the point.
+    ''' returns the top-level window, not the control under the point. Where no window is under the
+    ''' point, it returns zero.
     ''' </summary>
     Private Shared Function getAncestor(ByVal childWindow As IntPtr) As IntPtr
-        If childWindow <> IntPtr.Zero And GetParent(childWindow) = IntPtr.Zero Then
+        If childWindow = IntPtr.Zero Or GetParent(childWindow) = IntPtr.Zero Then
             Return childWindow
         Else
             Return getAncestor(GetParent(childWindow))
