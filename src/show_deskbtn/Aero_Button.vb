@@ -67,7 +67,7 @@ Public Class Aero_Button
     Private Declare Auto Function GetWindowRect Lib "user32.dll" (ByVal hwnd As Integer, ByRef lpRect As Rectangle) As Integer
 
     'Minimize Memory Usage
-    Declare Function SetProcessWorkingSetSize Lib "kernel32.dll" (ByVal process As IntPtr, ByVal minimumWorkingSetSize As Integer, ByVal maximumWorkingSetSize As Integer) As Integer
+    Declare Function SetProcessWorkingSetSize Lib "kernel32.dll" (ByVal process As IntPtr, ByVal minimumWorkingSetSize As IntPtr, ByVal maximumWorkingSetSize As IntPtr) As Integer
 
 
     'Adjust the size and position of the show_desk button according to the options
@@ -121,6 +121,10 @@ Public Class Aero_Button
             Me.left_box.Location = New Point(0, 2)
             Me.right_box.Location = New Point(My.Settings.my_width - 2, 2)
             Me.inside_box.Location = New Point(2, 2)
+
+            ' The skins and backgrounds of the last Adjust, released at the end once the new ones
+            ' are in place.
+            Dim old_images() As Image = {left_inactive, right_inactive, inside_inactive, top_inactive, bottom_inactive, left_mouseover, right_mouseover, inside_mouseover, top_mouseover, bottom_mouseover, left_pressed, right_pressed, inside_pressed, top_pressed, bottom_pressed, top_box.BackgroundImage, left_box.BackgroundImage, right_box.BackgroundImage, bottom_box.BackgroundImage, inside_box.BackgroundImage}
 
             'Set backgroudn image to screen capture so that show_box blends with the taskbar
             Dim rect_top As Rectangle = Me.Bounds
@@ -284,7 +288,7 @@ Public Class Aero_Button
 
             'right_box
             Dim prsd_right As New Bitmap(My.Resources.prsd_right)
-            Dim prsd_scaled_right As Bitmap = New Bitmap(ms_right.Width * 1, CInt(ms_right.Height * btw))
+            Dim prsd_scaled_right As Bitmap = New Bitmap(prsd_right.Width * 1, CInt(prsd_right.Height * btw))
             Dim prsd_right_g As Graphics = Graphics.FromImage(prsd_scaled_right)
             prsd_right_g.DrawImage(prsd_right, 0, 0, prsd_scaled_right.Width + 0, prsd_scaled_right.Height + 0)
 
@@ -377,6 +381,15 @@ Public Class Aero_Button
                 End Select
 
             End If
+
+            ' The Graphics, the source copies and the replaced images are no longer used.
+            For Each used As IDisposable In New IDisposable() {g_top, g_left, g_right, g_bottom, g_in, left_g1, inside_g, right_g, top_g, bottom_g, ms_left_g1, ms_inside_g, ms_right_g, ms_top_g, ms_bottom_g, prsd_left_g1, prsd_inside_g, prsd_right_g, prsd_top_g, prsd_bottom_g,
+                                                               L_Default, i_Default, r_Default, t_Default, b_Default, ms_left, ms_inside, ms_right, ms_top, ms_bottom, prsd_left, prsd_inside, prsd_right, prsd_top, prsd_bottom}
+                used.Dispose()
+            Next
+            For Each old_image As Image In old_images
+                If old_image IsNot Nothing Then old_image.Dispose()
+            Next
 
             ' Resets the minimize/restore toggle, so the next press under show_method 2 minimizes
             ' again.
@@ -811,7 +824,9 @@ Public Class Aero_Button
 
                 ' Passing -1 for both sizes asks Windows to trim as many pages as possible from
                 ' the working set.
-                SetProcessWorkingSetSize(Process.GetCurrentProcess.Handle, -1, -1)
+                Using current_process As Process = Process.GetCurrentProcess
+                    SetProcessWorkingSetSize(current_process.Handle, New IntPtr(-1), New IntPtr(-1))
+                End Using
                 ' Also trims every other running process named show_deskbtn, such as a second
                 ' instance.
                 Dim Processes() As Process = Process.GetProcessesByName("show_deskbtn")
@@ -819,7 +834,9 @@ Public Class Aero_Button
 
                 For Each aProcess In Processes
 
-                    SetProcessWorkingSetSize(aProcess.Handle, -1, -1)
+                    Using aProcess
+                        SetProcessWorkingSetSize(aProcess.Handle, New IntPtr(-1), New IntPtr(-1))
+                    End Using
 
                 Next
 

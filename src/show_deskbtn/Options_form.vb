@@ -39,7 +39,6 @@ Public Class Options_form
         My.Settings.my_width = WidthTracker.Value
         My.Settings.splash_tgl = splash_on.Checked
         My.Settings.chng_visibility = button_visible.Checked
-        My.Settings.chng_visibility = ms_md_visible.Enabled
         My.Settings.ms_md_on_off = ms_md_visible.Checked
         Dim hwnd As Long
         Dim my_rec As Rectangle

@@ -29,6 +29,9 @@ Public Class Splash_Screen
         Me.Size = New Point(350, 150)
         smallgr.Dispose()
         bigger.Dispose()
+        screenGraphics.Dispose()
+        image.Dispose()
+        blur.Dispose()
 
 
 
