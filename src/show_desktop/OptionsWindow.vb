@@ -9,7 +9,7 @@ Public Class OptionsWindow
     ''' </summary>
     Dim OriginallyMoved As Boolean
 
-    Private Sub SettingsForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub OptionsWindow_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         ' Value throws if the stored setting is outside the bar's range: width 5 to 50, opacities
         ' 50 to 255, delay 0.5 to 10.
         WidthBar.Value = Settings.ButtonWidth
@@ -42,7 +42,7 @@ Public Class OptionsWindow
         ApplyButton.Enabled = False
     End Sub
 
-    Private Sub ApplyButton_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
+    Private Sub ApplyButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
         Settings.ButtonWidth = WidthBar.Value
         Settings.ButtonOpacity = BtnOpacityBar.Value
         ' Neither or both checked falls back to method 1.
@@ -73,23 +73,23 @@ Public Class OptionsWindow
         Settings.Save()
     End Sub
 
-    Private Sub CloseButton_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
+    Private Sub CloseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
         Me.Close()
     End Sub
 
-    Private Sub ExitButton_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitButton.Click
+    Private Sub ExitButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitButton.Click
         StartForm.CloseAll()
     End Sub
 
-    Private Sub WidthBar_Scroll_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WidthBar.Scroll
+    Private Sub WidthBar_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WidthBar.Scroll
         WidthLabel.Text = (WidthBar.Value & " Pixels").ToString
     End Sub
 
-    Private Sub BtnOpacityBar_Scroll_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnOpacityBar.Scroll
+    Private Sub BtnOpacityBar_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnOpacityBar.Scroll
         BtnOpacityLabel.Text = (Math.Round((BtnOpacityBar.Value / 2.55), 0) & "%").ToString
     End Sub
 
-    Private Sub PeekOpacityBar_Scroll_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PeekOpacityBar.Scroll
+    Private Sub PeekOpacityBar_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PeekOpacityBar.Scroll
         PeekOpacityLabel.Text = (Math.Round((PeekOpacityBar.Value / 2.55), 0) & "%").ToString
     End Sub
 

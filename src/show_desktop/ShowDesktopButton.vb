@@ -375,41 +375,41 @@ Public Class ShowDesktopButton
         OptionsWindow.Show()
     End Sub
 
-    Private Sub SwitchUserToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SwitchUserButton.Click
+    Private Sub SwitchUserButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SwitchUserButton.Click
         ' Switch User calls the same LockWorkStation as Lock.
         LockWorkStation()
     End Sub
 
 
-    Private Sub LogOffToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LogOffButton.Click
+    Private Sub LogOffButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LogOffButton.Click
         ' 0 is EWX_LOGOFF without EWX_FORCE.
         ExitWindowsEx(0, 0)
     End Sub
 
 
-    Private Sub LockToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LockButton.Click
+    Private Sub LockButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LockButton.Click
         LockWorkStation()
     End Sub
 
 
-    Private Sub RestartToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RestartButton.Click
+    Private Sub RestartButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RestartButton.Click
         ' "-t 00" restarts with no countdown.
         System.Diagnostics.Process.Start("shutdown", "-r -t 00")
     End Sub
 
 
-    Private Sub HibernateToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HibernateButton.Click
+    Private Sub HibernateButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HibernateButton.Click
         ' force is True and wake events are disabled.
         Application.SetSuspendState(PowerState.Hibernate, True, True)
     End Sub
 
 
-    Private Sub ShutdownToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShutdownButton.Click
+    Private Sub ShutdownButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShutdownButton.Click
         System.Diagnostics.Process.Start("shutdown", "-s -t 00")
     End Sub
 
 
-    Private Sub SleepToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SleepButton.Click
+    Private Sub SleepButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SleepButton.Click
         Application.SetSuspendState(PowerState.Suspend, True, True)
     End Sub
 

@@ -121,7 +121,7 @@ Public Class SplashWindow
     End Sub
 #End Region
 #Region "Form Events"
-    Private Sub SplashForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub SplashWindow_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Width = SplashImage.Width
         Me.Height = SplashImage.Height
         ' Centers the form on the primary screen, whose bounds start at 0,0. Example: a 1920x1080

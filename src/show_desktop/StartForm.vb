@@ -72,7 +72,7 @@ Private Shared Function GetForegroundWindow() As IntPtr
 
 
     'Start things up here
-    Private Sub MasterForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub StartForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Load the settings
         Settings.Load()
 
@@ -130,11 +130,11 @@ Private Shared Function GetForegroundWindow() As IntPtr
     Protected Overrides ReadOnly Property CreateParams() As System.Windows.Forms.CreateParams
         Get
             Dim CP As CreateParams
-            Dim Set_WS_EX_TOOLWINDOW As SecurityPermission
-            Set_WS_EX_TOOLWINDOW = New SecurityPermission(PermissionState.Unrestricted)
+            Dim perm As SecurityPermission
+            perm = New SecurityPermission(PermissionState.Unrestricted)
             ' This throws a SecurityException unless the code runs with unrestricted permissions,
             ' so window creation fails under partial trust.
-            Set_WS_EX_TOOLWINDOW.Demand()
+            perm.Demand()
             CP = MyBase.CreateParams    ' 1. Accede à la propriété CreateParams.
             ' Assigning rather than OR-ing drops every extended style the base class set. &H80000
             ' is WS_EX_LAYERED.

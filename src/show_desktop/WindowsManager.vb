@@ -86,7 +86,7 @@ Public Class WindowsManager
     Private Shared Function EnumWinProc(ByVal hwnd As IntPtr, ByVal lParam As Integer) As Boolean
         ' The app's own windows, the Progman window and the Start button are left out, as are
         ' listed classes, minimized windows and windows with the WS_CHILD style.
-        If ((IsWindowVisible(hwnd) = True) And hwnd <> StartForm.ProgmanHwnd And hwnd <> StartForm.Handle And hwnd <> ShowDesktopButton.Handle And hwnd <> TaskbarManager.StartButtonHandle) And Not (isExlcuded(hwnd)) And hasSize(hwnd) And IsIconic(hwnd) = False And isChildWindow(hwnd) = False Then 'exclude the progman window
+        If ((IsWindowVisible(hwnd) = True) And hwnd <> StartForm.ProgmanHwnd And hwnd <> StartForm.Handle And hwnd <> ShowDesktopButton.Handle And hwnd <> TaskbarManager.StartButtonHandle) And Not (isExcluded(hwnd)) And hasSize(hwnd) And IsIconic(hwnd) = False And isChildWindow(hwnd) = False Then 'exclude the progman window
             ReDim Preserve returnArray(returnArray.Length)
             returnArray(returnArray.Length - 1) = New VirtualWindow(hwnd)
         End If
@@ -96,7 +96,7 @@ Public Class WindowsManager
     ''' Matches the window's class name, read up to 256 characters, against the second element of
     ''' each exclusion entry.
     ''' </summary>
-    Private Shared Function isExlcuded(ByVal hwnd As IntPtr) As Boolean
+    Private Shared Function isExcluded(ByVal hwnd As IntPtr) As Boolean
         Dim sb As New System.Text.StringBuilder("", 256)
         GetClassName(hwnd, sb, 256)
         For Each item In Settings.ExclusionList
