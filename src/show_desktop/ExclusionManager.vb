@@ -133,7 +133,7 @@ Public Class ExclusionManager
         ExcludedWindowsViewer.BeginUpdate()
         ExcludedWindowsViewer.Items.Clear()
         For Each ExcludedWindowArray As String() In Settings.ExclusionList
-            ExcludedWindowsViewer.Items.Add(ExcludedWindowArray(0).ToString)
+            ExcludedWindowsViewer.Items.Add(ExcludedWindowArray(0))
         Next
         ExcludedWindowsViewer.EndUpdate()
     End Sub
@@ -159,7 +159,7 @@ Public Class ExclusionManager
         'Get current open windows
         OpenWindowsList = WindowsManager.ReturnOpenWindows
 
-        'Get the icon associated with each owindow
+        'Get the icon associated with each window
         For Each Window As VirtualWindow In OpenWindowsList
             Dim WindowIcon As Icon = WindowsManager.GetWindowIcon(Window.Handle)
             If Not IsNothing(WindowIcon) Then
@@ -203,7 +203,7 @@ Public Class ExclusionManager
         'Update list from settings file.
         ExcludedWindowsViewer.Items.Clear()
         For Each ExcludedWindowArray As String() In Settings.ExclusionList
-            ExcludedWindowsViewer.Items.Add(ExcludedWindowArray(0).ToString)
+            ExcludedWindowsViewer.Items.Add(ExcludedWindowArray(0))
         Next
 
         ExcludedWindowsViewer.EndUpdate()

@@ -227,7 +227,7 @@ Public Class GlassWindow
         ' The Double results are rounded to Integer when the Rectangle is built.
         Dim source As Rectangle = New Rectangle((linkedWindow.Rect.Location.X - VirtualScreen.X) / screenWidthRatio, (linkedWindow.Rect.Location.Y - VirtualScreen.Y) / screenHeightRatio, linkedWindow.Rect.Width / screenWidthRatio, linkedWindow.Rect.Height / screenHeightRatio)
         ' Stripes fill the area inside the 25 px margin, which is the window's own rect.
-        Dim destination As Rectangle = New Rectangle(50 * 0.5, 50 * 0.5, glassImage.Width - 50, glassImage.Height - 50)
+        Dim destination As Rectangle = New Rectangle(25, 25, glassImage.Width - 50, glassImage.Height - 50)
 
         g.DrawImage(stripes, destination, source, GraphicsUnit.Pixel)
 
@@ -315,18 +315,11 @@ Public Class GlassWindow
         ' The form is shown first so its handle exists before setGlassImage draws into it.
         Me.Show()
 
-        ''Constants
-        Const SWP_NOSIZE As UInt32 = &H1
-        Const SWP_NOACTIVATE As UInt32 = &H10
-
-
         ' SWP_NOSIZE makes the zero size ignored, and SWP_NOACTIVATE keeps focus unchanged.
         SetWindowPos(linkedWindow.Handle, New IntPtr(0), 32000, 32000, 0, 0, SWP_NOSIZE Or SWP_NOACTIVATE) 'Move window out of the way
         setGlassImage(Settings.PeekOpacity)
     End Sub
     Private Sub immediatelyUnPeek()
-        Const SWP_NOSIZE As UInt32 = &H1
-        Const SWP_NOACTIVATE As UInt32 = &H10
         SetWindowPos(linkedWindow.Handle, New IntPtr(0), linkedWindow.Rect.X, linkedWindow.Rect.Y, 0, 0, SWP_NOSIZE Or SWP_NOACTIVATE) 'Return window to original position
         ' Style is written back as the extended style, which undoes any layered flag added by
         ' fadePeek.
@@ -348,8 +341,6 @@ Public Class GlassWindow
 
     End Sub
     Private Sub fadeUnPeek()
-        Const SWP_NOSIZE As UInt32 = &H1
-        Const SWP_NOACTIVATE As UInt32 = &H10
         ' The window is put back before it fades in. The fade-out is stopped in case unpeek
         ' arrives mid-fade.
         SetWindowPos(linkedWindow.Handle, New IntPtr(0), linkedWindow.Rect.X, linkedWindow.Rect.Y, 0, 0, SWP_NOSIZE Or SWP_NOACTIVATE) 'Return window to original position
@@ -370,16 +361,12 @@ Public Class GlassWindow
     Private formAlphaValue As Integer = 255
 
     Private Sub FadeOutTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FadeOutTimer.Tick
-        Const SWP_NOSIZE As UInt32 = &H1
-        Const SWP_NOACTIVATE As UInt32 = &H10
-
         If formAlphaValue > 0 Then
             ' Steps of 85 run 255, 170, 85, 0, so a fade-out takes three ticks, about 120 ms, and
             ' the move off screen comes on the fourth. The value stays within Byte range only
             ' because 85 divides 255. Any other step would pass below 0 or above 255.
             formAlphaValue -= 85
-            ' 2 is LWA_ALPHA.
-            SetLayeredWindowAttributes(linkedWindow.Handle, 0, formAlphaValue, 2)
+            SetLayeredWindowAttributes(linkedWindow.Handle, 0, formAlphaValue, LWA_ALPHA)
         Else
             SetWindowPos(linkedWindow.Handle, New IntPtr(0), 32000, 32000, 0, 0, SWP_NOSIZE Or SWP_NOACTIVATE) 'Move window out of the way
             FadeOutTimer.Stop()

@@ -13,10 +13,10 @@ Public Class OptionsWindow
         ' Value throws if the stored setting is outside the bar's range: width 5 to 50, opacities
         ' 50 to 255, delay 0.5 to 10.
         WidthBar.Value = Settings.ButtonWidth
-        WidthLabel.Text = (WidthBar.Value & " Pixels").ToString
+        WidthLabel.Text = WidthBar.Value & " Pixels"
         BtnOpacityBar.Value = Settings.ButtonOpacity
         ' Maps 50 to 255 onto a percentage, e.g. 230 / 2.55 rounds to 90%.
-        BtnOpacityLabel.Text = (Math.Round((BtnOpacityBar.Value / 2.55), 0) & "%").ToString
+        BtnOpacityLabel.Text = Math.Round((BtnOpacityBar.Value / 2.55), 0) & "%"
         ' Any other stored value leaves the designer default, Toggle Desktop.
         If Settings.MinimizeMethod = 1 Then
             ToggleBox.Checked = True
@@ -28,7 +28,7 @@ Public Class OptionsWindow
         EnablePeekBox.Checked = Settings.EnablePeek
         EnableFadingBox.Checked = Settings.FadePeek
         PeekOpacityBar.Value = Settings.PeekOpacity
-        PeekOpacityLabel.Text = (Math.Round((PeekOpacityBar.Value / 2.55), 0) & "%").ToString
+        PeekOpacityLabel.Text = Math.Round((PeekOpacityBar.Value / 2.55), 0) & "%"
         PeekDelayBox.Value = Settings.PeekDelay
         MoveClockBox.Checked = Settings.MoveClock
         OriginallyMoved = Settings.MoveClock
@@ -82,15 +82,15 @@ Public Class OptionsWindow
     End Sub
 
     Private Sub WidthBar_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WidthBar.Scroll
-        WidthLabel.Text = (WidthBar.Value & " Pixels").ToString
+        WidthLabel.Text = WidthBar.Value & " Pixels"
     End Sub
 
     Private Sub BtnOpacityBar_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnOpacityBar.Scroll
-        BtnOpacityLabel.Text = (Math.Round((BtnOpacityBar.Value / 2.55), 0) & "%").ToString
+        BtnOpacityLabel.Text = Math.Round((BtnOpacityBar.Value / 2.55), 0) & "%"
     End Sub
 
     Private Sub PeekOpacityBar_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PeekOpacityBar.Scroll
-        PeekOpacityLabel.Text = (Math.Round((PeekOpacityBar.Value / 2.55), 0) & "%").ToString
+        PeekOpacityLabel.Text = Math.Round((PeekOpacityBar.Value / 2.55), 0) & "%"
     End Sub
 
     Private Sub DefaultButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DefaultButton.Click
@@ -106,9 +106,9 @@ Public Class OptionsWindow
         ShowSplashBox.Checked = True
         RunAtStartupBox.Checked = False
         ' Setting Value in code does not raise Scroll, so the labels are refreshed here.
-        PeekOpacityLabel.Text = (Math.Round((PeekOpacityBar.Value / 2.55), 0) & "%").ToString
-        BtnOpacityLabel.Text = (Math.Round((BtnOpacityBar.Value / 2.55), 0) & "%").ToString
-        WidthLabel.Text = (WidthBar.Value & " Pixels").ToString
+        PeekOpacityLabel.Text = Math.Round((PeekOpacityBar.Value / 2.55), 0) & "%"
+        BtnOpacityLabel.Text = Math.Round((BtnOpacityBar.Value / 2.55), 0) & "%"
+        WidthLabel.Text = WidthBar.Value & " Pixels"
     End Sub
 End Class
 End Namespace

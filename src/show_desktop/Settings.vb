@@ -46,7 +46,7 @@ Public Class Settings
         If ShowOnStartup Then
             ' Load the registry key for the auto-start programs
             Dim regkey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
-            regkey.SetValue("Show Desktop", Application.ExecutablePath.ToString)
+            regkey.SetValue("Show Desktop", Application.ExecutablePath)
             regkey.Close()
         Else
             ' Delete this value from the registry if the user chooses not to load the program at startup
@@ -72,20 +72,20 @@ Public Class Settings
         On Error GoTo ErrorHandler
         ' This test is true for any Boolean. Its only effect is to raise an error when field 1 is
         ' not a Boolean.
-        If CBool(values(1).ToString) Or Not CBool(values(1).ToString) Then
+        If CBool(values(1)) Or Not CBool(values(1)) Then
             Dim iniValues(11 + CDbl(values(10)) * 2 - 1) As String
             iniValues = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Show Desktop Settings", "Settings", Nothing)
 
-            MinimizeMethod = CInt(iniValues(0).ToString)
-            EnablePeek = CBool(iniValues(1).ToString)
-            ButtonWidth = CInt(iniValues(2).ToString)
-            ButtonOpacity = CInt(iniValues(3).ToString)
-            PeekOpacity = CInt(iniValues(4).ToString)
-            ShowSplash = CBool(iniValues(5).ToString)
-            PeekDelay = CDbl(iniValues(6).ToString)
-            MoveClock = CBool(iniValues(7).ToString)
-            FadePeek = CBool(iniValues(8).ToString)
-            ShowOnStartup = CBool(iniValues(9).ToString)
+            MinimizeMethod = CInt(iniValues(0))
+            EnablePeek = CBool(iniValues(1))
+            ButtonWidth = CInt(iniValues(2))
+            ButtonOpacity = CInt(iniValues(3))
+            PeekOpacity = CInt(iniValues(4))
+            ShowSplash = CBool(iniValues(5))
+            PeekDelay = CDbl(iniValues(6))
+            MoveClock = CBool(iniValues(7))
+            FadePeek = CBool(iniValues(8))
+            ShowOnStartup = CBool(iniValues(9))
             ' The pair count comes from the array length, not index 10. For example, 17 entries
             ' give (17-11)/2 = 3 pairs. Pairs are appended to whatever the list already holds.
             For i As Double = 0 To (iniValues.Count - 11) / 2 - 1
@@ -97,7 +97,7 @@ Public Class Settings
             If ShowOnStartup Then
                 ' Load the registry key for the auto-start programs
                 Dim regkey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
-                regkey.SetValue("Show Desktop", Application.ExecutablePath.ToString)
+                regkey.SetValue("Show Desktop", Application.ExecutablePath)
                 regkey.Close()
             Else
                 ' Delete this value from the registry if the user chooses not to load the program at startup

@@ -382,8 +382,8 @@ Public Class ShowDesktopButton
 
 
     Private Sub LogOffButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LogOffButton.Click
-        ' 0 is EWX_LOGOFF without EWX_FORCE.
-        ExitWindowsEx(0, 0)
+        ' Without EWX_FORCE.
+        ExitWindowsEx(EWX_LOGOFF, 0)
     End Sub
 
 

@@ -179,7 +179,7 @@ Public Class WindowsManager
         Try
             ' Any nonzero value turns the exclusion on. A missing dwmapi.dll throws at the call
             ' and is swallowed here.
-            DwmSetWindowAttribute(handle, CInt(DWMWINDOWATTRIBUTE.DWMWA_EXCLUDED_FROM_PEEK), CInt(2), Marshal.SizeOf(GetType(Int32)))
+            DwmSetWindowAttribute(handle, DWMWINDOWATTRIBUTE.DWMWA_EXCLUDED_FROM_PEEK, 2, Marshal.SizeOf(GetType(Int32)))
         Catch ex As Exception
             'do nothing.
         End Try
@@ -211,8 +211,7 @@ Public Class WindowsManager
         If IntPtr.Size > 4 Then
             Return GetClassLongPtr64(hWnd, nIndex)
         End If
-        Dim p As IntPtr = New IntPtr(GetClassLongPtr32(hWnd, nIndex))
-        Return p
+        Return New IntPtr(GetClassLongPtr32(hWnd, nIndex))
     End Function
 
     ''' <summary>
@@ -220,15 +219,15 @@ Public Class WindowsManager
     ''' and small icons. Returns Nothing if all are zero.
     ''' </summary>
     Public Shared Function GetWindowIcon(hwnd As IntPtr) As Icon
-        Dim IconHandle As IntPtr = SendMessage(hwnd, WM_GETICON, 0, 0)
+        Dim IconHandle As IntPtr = SendMessage(hwnd, WM_GETICON, ICON_SMALL, 0)
 
         If (IconHandle = IntPtr.Zero) Then
-            IconHandle = SendMessage(hwnd, WM_GETICON, 2, 0)
+            IconHandle = SendMessage(hwnd, WM_GETICON, ICON_SMALL2, 0)
 
         End If
 
         If (IconHandle = IntPtr.Zero) Then
-            IconHandle = SendMessage(hwnd, WM_GETICON, 1, 0)
+            IconHandle = SendMessage(hwnd, WM_GETICON, ICON_BIG, 0)
 
         End If
 
