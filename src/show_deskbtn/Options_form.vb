@@ -68,7 +68,7 @@ Public Class Options_form
         Aero_Button.give_mem.Start()
         Aero_Button.FlushMemory()
     End Sub
-    Private Sub Form2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Options_form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         My.Settings.Reload()
         ' Stored values must lie within the control ranges (delay 0 to 5, width 10 to 35), or
         ' setting Value throws.
@@ -165,12 +165,10 @@ Public Class Options_form
     ''' unchanged.
     ''' </summary>
     Private Sub button_visible_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles button_visible.MouseUp
-        Dim state_holder As Boolean
-        state_holder = button_visible.Checked
-        If (state_holder = False) Then
+        If (button_visible.Checked = False) Then
             ms_md_visible.Checked = False
             ms_md_visible.Enabled = False
-        ElseIf (state_holder = True) Then
+        ElseIf (button_visible.Checked = True) Then
             ms_md_visible.Enabled = True
         End If
     End Sub
