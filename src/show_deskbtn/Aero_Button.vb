@@ -28,9 +28,9 @@ Public Class Aero_Button
 
     ''' <summary>
     ''' True from the moment delay_timer minimizes windows until the pointer leaves inside_box and
-    ''' they are restored. This is not My.Settings.ms_delay, which is the hover delay in seconds.
+    ''' they are restored.
     ''' </summary>
-    Private ms_delay As Boolean
+    Private hover_minimized As Boolean
 
     ''' <summary>
     ''' Toggle for show_method 2. False means the next press minimizes all windows, True means it
@@ -80,8 +80,8 @@ Public Class Aero_Button
         End While
 
         Dim rect As New Rectangle
-        Dim v As Long = FindWindow("Shell_TrayWnd", Nothing)
-        GetWindowRect(v, rect)
+        Dim hwnd As Long = FindWindow("Shell_TrayWnd", Nothing)
+        GetWindowRect(hwnd, rect)
 
         ' GetWindowRect fills a Win32 RECT (left, top, right, bottom) into this Rectangle, so
         ' rect.Y is the taskbar's top edge and rect.Height is its bottom edge, not its height.
@@ -158,83 +158,83 @@ Public Class Aero_Button
             g_in.CopyFromScreen(rect_top.X, rect_top.Y, -2, -2, rect_top.Size, CopyPixelOperation.SourceCopy)
             Me.inside_box.BackgroundImage = bit_in
 
-            '---------------btw---------------
+            '---------------Scales---------------
             'Set height and width scale parameters
             Dim size_top As Integer = Me.Height - 3
             ' Vertical scale for the left, inside and right images. At height 30 it is 27 / 26 ≈
             ' 1.04.
-            Dim btw As Single = Single.Parse((size_top) / 26) '26=height of top.png
+            Dim height_scale As Single = size_top / 26 '26=height of top.png
 
             Dim size_width As Integer = My.Settings.my_width - 3
             ' Horizontal scale for the inside image only. At width 15 it is 12 / 11 ≈ 1.09.
-            Dim btwr As Single = Single.Parse((size_width) / 11) '11=width of inside.png
+            Dim inside_width_scale As Single = size_width / 11 '11=width of inside.png
 
-            Dim sizw_height As Single
+            Dim edge_width_scale As Single
 
             ' Horizontal scale for the top and bottom images, with a divisor picked per width
             ' band. At width 15 it is 11 / 11 = 1. Widths below 10 match no branch, so the scale
             ' stays 0 and the top and bottom bitmaps below would be zero pixels wide, which the
             ' Bitmap constructor rejects.
             If My.Settings.my_width = 10 Then 'width of the program
-                sizw_height = Single.Parse((My.Settings.my_width - 4) / 9.5) '(size_height)/9.5 =Height/(9.5 x Scale of inside.png)
+                edge_width_scale = (My.Settings.my_width - 4) / 9.5 '(size_height)/9.5 =Height/(9.5 x Scale of inside.png)
             ElseIf My.Settings.my_width = 11 Then
-                sizw_height = Single.Parse((My.Settings.my_width - 4) / 10.5)
+                edge_width_scale = (My.Settings.my_width - 4) / 10.5
             ElseIf My.Settings.my_width = 12 Then
-                sizw_height = Single.Parse((My.Settings.my_width - 4) / 10.4)
+                edge_width_scale = (My.Settings.my_width - 4) / 10.4
             ElseIf My.Settings.my_width = 13 Then
-                sizw_height = Single.Parse((My.Settings.my_width - 4) / 10.5)
+                edge_width_scale = (My.Settings.my_width - 4) / 10.5
             ElseIf My.Settings.my_width = 14 Then
-                sizw_height = Single.Parse((My.Settings.my_width - 4) / 10.5)
+                edge_width_scale = (My.Settings.my_width - 4) / 10.5
             ElseIf My.Settings.my_width >= 15 And My.Settings.my_width < 17 Then
-                sizw_height = Single.Parse((My.Settings.my_width - 4) / 11)
+                edge_width_scale = (My.Settings.my_width - 4) / 11
             ElseIf My.Settings.my_width = 17 Then 'width of the program
-                sizw_height = Single.Parse((My.Settings.my_width - 4) / 11.5) '(size_height)/9.5 =Height/(9.5 x Scale of inside.png)
+                edge_width_scale = (My.Settings.my_width - 4) / 11.5 '(size_height)/9.5 =Height/(9.5 x Scale of inside.png)
             ElseIf My.Settings.my_width = 18 Then
-                sizw_height = Single.Parse((My.Settings.my_width - 4) / 12)
+                edge_width_scale = (My.Settings.my_width - 4) / 12
             ElseIf My.Settings.my_width = 19 Then
-                sizw_height = Single.Parse((My.Settings.my_width - 4) / 12)
+                edge_width_scale = (My.Settings.my_width - 4) / 12
             ElseIf My.Settings.my_width >= 20 And My.Settings.my_width < 23 Then
-                sizw_height = Single.Parse((My.Settings.my_width - 4) / 11.5)
+                edge_width_scale = (My.Settings.my_width - 4) / 11.5
             ElseIf My.Settings.my_width >= 23 And My.Settings.my_width < 26 Then
-                sizw_height = Single.Parse((My.Settings.my_width - 4) / 12)
+                edge_width_scale = (My.Settings.my_width - 4) / 12
             ElseIf My.Settings.my_width >= 26 And My.Settings.my_width < 29 Then
-                sizw_height = Single.Parse((My.Settings.my_width - 4) / 12.4) 'the smaller this number the higher the button
+                edge_width_scale = (My.Settings.my_width - 4) / 12.4 'the smaller this number the higher the button
             ElseIf My.Settings.my_width >= 29 Then 'width of the program
-                sizw_height = Single.Parse((My.Settings.my_width - 4) / 12.5)
+                edge_width_scale = (My.Settings.my_width - 4) / 12.5
             End If
 
             'Repeat for every image
 
             'left_box Repeat for every image
             Dim L_Default As New Bitmap(My.Resources.in_left)
-            ' Left and right keep their width and stretch in height by btw. Inside stretches both
-            ' ways, and top and bottom stretch only in width. The same pattern repeats for the
-            ' hover and pressed sets below.
-            Dim scaled_left As Bitmap = New Bitmap(L_Default.Width * 1, CInt(L_Default.Height * btw))
+            ' Left and right keep their width and stretch in height by height_scale. Inside
+            ' stretches both ways, and top and bottom stretch only in width. The same pattern
+            ' repeats for the hover and pressed sets below.
+            Dim scaled_left As Bitmap = New Bitmap(L_Default.Width * 1, CInt(L_Default.Height * height_scale))
             Dim left_g1 As Graphics = Graphics.FromImage(scaled_left)
             left_g1.DrawImage(L_Default, 0, 0, scaled_left.Width + 0, scaled_left.Height + 0)
 
             'inside_box 'Repeat for every image
             Dim i_Default As New Bitmap(My.Resources.in_inside)
-            Dim scaled_inside As Bitmap = New Bitmap(CInt(i_Default.Width * btwr), CInt(i_Default.Height * btw))
+            Dim scaled_inside As Bitmap = New Bitmap(CInt(i_Default.Width * inside_width_scale), CInt(i_Default.Height * height_scale))
             Dim inside_g As Graphics = Graphics.FromImage(scaled_inside)
             inside_g.DrawImage(i_Default, 0, 0, scaled_inside.Width + 0, scaled_inside.Height + 0)
 
             'right_box
             Dim r_Default As New Bitmap(My.Resources.in_right)
-            Dim scaled_right As Bitmap = New Bitmap(r_Default.Width * 1, CInt(r_Default.Height * btw))
+            Dim scaled_right As Bitmap = New Bitmap(r_Default.Width * 1, CInt(r_Default.Height * height_scale))
             Dim right_g As Graphics = Graphics.FromImage(scaled_right)
             right_g.DrawImage(r_Default, 0, 0, scaled_right.Width + 0, scaled_right.Height + 0)
 
             'top_box
             Dim t_Default As New Bitmap(My.Resources.in_top)
-            Dim scaled_top As Bitmap = New Bitmap(CInt(t_Default.Width * sizw_height), t_Default.Height * 1)
+            Dim scaled_top As Bitmap = New Bitmap(CInt(t_Default.Width * edge_width_scale), t_Default.Height * 1)
             Dim top_g As Graphics = Graphics.FromImage(scaled_top)
             top_g.DrawImage(t_Default, 0, 0, scaled_top.Width + 0, scaled_top.Height + 0)
 
             'bottom_box
             Dim b_Default As New Bitmap(My.Resources.in_bottom)
-            Dim scaled_bottom As Bitmap = New Bitmap(CInt(b_Default.Width * sizw_height), b_Default.Height * 1)
+            Dim scaled_bottom As Bitmap = New Bitmap(CInt(b_Default.Width * edge_width_scale), b_Default.Height * 1)
             Dim bottom_g As Graphics = Graphics.FromImage(scaled_bottom)
             bottom_g.DrawImage(b_Default, 0, 0, scaled_bottom.Width + 0, scaled_bottom.Height + 0)
 
@@ -244,31 +244,31 @@ Public Class Aero_Button
 
             'left_box Repeat for every image
             Dim ms_left As New Bitmap(My.Resources.ms_left)
-            Dim ms_scaled_left As Bitmap = New Bitmap(ms_left.Width * 1, CInt(ms_left.Height * btw))
+            Dim ms_scaled_left As Bitmap = New Bitmap(ms_left.Width * 1, CInt(ms_left.Height * height_scale))
             Dim ms_left_g1 As Graphics = Graphics.FromImage(ms_scaled_left)
             ms_left_g1.DrawImage(ms_left, 0, 0, ms_scaled_left.Width + 0, ms_scaled_left.Height + 0)
 
             'inside_box 'Repeat for every image
             Dim ms_inside As New Bitmap(My.Resources.ms_inside)
-            Dim ms_scaled_inside As Bitmap = New Bitmap(CInt(ms_inside.Width * btwr), CInt(ms_inside.Height * btw))
+            Dim ms_scaled_inside As Bitmap = New Bitmap(CInt(ms_inside.Width * inside_width_scale), CInt(ms_inside.Height * height_scale))
             Dim ms_inside_g As Graphics = Graphics.FromImage(ms_scaled_inside)
             ms_inside_g.DrawImage(ms_inside, 0, 0, ms_scaled_inside.Width + 0, ms_scaled_inside.Height + 0)
 
             'right_box
             Dim ms_right As New Bitmap(My.Resources.ms_right)
-            Dim ms_scaled_right As Bitmap = New Bitmap(ms_right.Width * 1, CInt(ms_right.Height * btw))
+            Dim ms_scaled_right As Bitmap = New Bitmap(ms_right.Width * 1, CInt(ms_right.Height * height_scale))
             Dim ms_right_g As Graphics = Graphics.FromImage(ms_scaled_right)
             ms_right_g.DrawImage(ms_right, 0, 0, ms_scaled_right.Width + 0, ms_scaled_right.Height + 0)
 
             'top_box
             Dim ms_top As New Bitmap(My.Resources.ms_top)
-            Dim ms_scaled_top As Bitmap = New Bitmap(CInt(ms_top.Width * sizw_height), ms_top.Height * 1)
+            Dim ms_scaled_top As Bitmap = New Bitmap(CInt(ms_top.Width * edge_width_scale), ms_top.Height * 1)
             Dim ms_top_g As Graphics = Graphics.FromImage(ms_scaled_top)
             ms_top_g.DrawImage(ms_top, 0, 0, ms_scaled_top.Width + 0, ms_scaled_top.Height + 0)
 
             'bottom_box
             Dim ms_bottom As New Bitmap(My.Resources.ms_bottom)
-            Dim ms_scaled_bottom As Bitmap = New Bitmap(CInt(ms_bottom.Width * sizw_height), ms_bottom.Height * 1)
+            Dim ms_scaled_bottom As Bitmap = New Bitmap(CInt(ms_bottom.Width * edge_width_scale), ms_bottom.Height * 1)
             Dim ms_bottom_g As Graphics = Graphics.FromImage(ms_scaled_bottom)
             ms_bottom_g.DrawImage(ms_bottom, 0, 0, ms_scaled_bottom.Width + 0, ms_scaled_bottom.Height + 0)
 
@@ -276,31 +276,31 @@ Public Class Aero_Button
 
             'left_box Repeat for every image
             Dim prsd_left As New Bitmap(My.Resources.prsd_left)
-            Dim prsd_scaled_left As Bitmap = New Bitmap(prsd_left.Width * 1, CInt(prsd_left.Height * btw))
+            Dim prsd_scaled_left As Bitmap = New Bitmap(prsd_left.Width * 1, CInt(prsd_left.Height * height_scale))
             Dim prsd_left_g1 As Graphics = Graphics.FromImage(prsd_scaled_left)
             prsd_left_g1.DrawImage(prsd_left, 0, 0, prsd_scaled_left.Width + 0, prsd_scaled_left.Height + 0)
 
             'inside_box 'Repeat for every image
             Dim prsd_inside As New Bitmap(My.Resources.prsd_inside)
-            Dim prsd_scaled_inside As Bitmap = New Bitmap(CInt(prsd_inside.Width * btwr), CInt(prsd_inside.Height * btw))
+            Dim prsd_scaled_inside As Bitmap = New Bitmap(CInt(prsd_inside.Width * inside_width_scale), CInt(prsd_inside.Height * height_scale))
             Dim prsd_inside_g As Graphics = Graphics.FromImage(prsd_scaled_inside)
             prsd_inside_g.DrawImage(prsd_inside, 0, 0, prsd_scaled_inside.Width + 0, prsd_scaled_inside.Height + 0)
 
             'right_box
             Dim prsd_right As New Bitmap(My.Resources.prsd_right)
-            Dim prsd_scaled_right As Bitmap = New Bitmap(prsd_right.Width * 1, CInt(prsd_right.Height * btw))
+            Dim prsd_scaled_right As Bitmap = New Bitmap(prsd_right.Width * 1, CInt(prsd_right.Height * height_scale))
             Dim prsd_right_g As Graphics = Graphics.FromImage(prsd_scaled_right)
             prsd_right_g.DrawImage(prsd_right, 0, 0, prsd_scaled_right.Width + 0, prsd_scaled_right.Height + 0)
 
             'top_box
             Dim prsd_top As New Bitmap(My.Resources.prsd_top)
-            Dim prsd_scaled_top As Bitmap = New Bitmap(CInt(prsd_top.Width * sizw_height), prsd_top.Height * 1)
+            Dim prsd_scaled_top As Bitmap = New Bitmap(CInt(prsd_top.Width * edge_width_scale), prsd_top.Height * 1)
             Dim prsd_top_g As Graphics = Graphics.FromImage(prsd_scaled_top)
             prsd_top_g.DrawImage(prsd_top, 0, 0, prsd_scaled_top.Width + 0, prsd_scaled_top.Height + 0)
 
             'bottom_box
             Dim prsd_bottom As New Bitmap(My.Resources.prsd_bottom)
-            Dim prsd_scaled_bottom As Bitmap = New Bitmap(CInt(prsd_bottom.Width * sizw_height), prsd_bottom.Height * 1)
+            Dim prsd_scaled_bottom As Bitmap = New Bitmap(CInt(prsd_bottom.Width * edge_width_scale), prsd_bottom.Height * 1)
             Dim prsd_bottom_g As Graphics = Graphics.FromImage(prsd_scaled_bottom)
             prsd_bottom_g.DrawImage(prsd_bottom, 0, 0, prsd_scaled_bottom.Width + 0, prsd_scaled_bottom.Height + 0)
 
@@ -406,8 +406,8 @@ Public Class Aero_Button
     Private Sub Aero_Button_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim rect As New Rectangle
-        Dim v As Long = FindWindow("Shell_TrayWnd", Nothing)
-        GetWindowRect(v, rect)
+        Dim hwnd As Long = FindWindow("Shell_TrayWnd", Nothing)
+        GetWindowRect(hwnd, rect)
 
         ' Same test as in Adjust. With the RECT layout described there, bottom = screen height -
         ' top holds only for a taskbar spanning the full height, docked left or right.
@@ -415,8 +415,8 @@ Public Class Aero_Button
             MsgBox("Please move the taskbar to the top or bottom of the screen for this program to work properly     ", MsgBoxStyle.Critical, "Error")
             Me.Close()
         Else
-            v = FindWindow("Shell_TrayWnd", Nothing)
-            SetParent(Me.Handle, v)
+            hwnd = FindWindow("Shell_TrayWnd", Nothing)
+            SetParent(Me.Handle, hwnd)
             Me.Adjust()
             Me.Visible = True
 
@@ -564,7 +564,7 @@ Public Class Aero_Button
             ' If the timer has already minimized windows, leaving restores them with Win+Shift+M.
             ' Otherwise the pending timer is cancelled so nothing gets minimized. The XP and
             ' Vista/7 sequences press Win and Shift in opposite order and release them in reverse.
-            If ms_delay = True Then
+            If hover_minimized = True Then
                 If os_name = "Windows XP" Then
                     Keybd_event(VK_LWIN, 0, 0, 0)
                     Keybd_event(VK_SHIFT, 0, 0, 0)
@@ -572,7 +572,7 @@ Public Class Aero_Button
                     Keybd_event(VK_M, 0, KEYEVENTF_KEYUP, 0)
                     Keybd_event(VK_SHIFT, 0, KEYEVENTF_KEYUP, 0)
                     Keybd_event(VK_LWIN, 0, KEYEVENTF_KEYUP, 0)
-                    ms_delay = False
+                    hover_minimized = False
                 ElseIf os_name = "Vista/7" Then
                     Keybd_event(VK_SHIFT, 0, 0, 0)
                     Keybd_event(VK_LWIN, 0, 0, 0)
@@ -580,7 +580,7 @@ Public Class Aero_Button
                     Keybd_event(VK_M, 0, KEYEVENTF_KEYUP, 0)
                     Keybd_event(VK_LWIN, 0, KEYEVENTF_KEYUP, 0)
                     Keybd_event(VK_SHIFT, 0, KEYEVENTF_KEYUP, 0)
-                    ms_delay = False
+                    hover_minimized = False
                 End If
 
             Else
@@ -747,8 +747,8 @@ Public Class Aero_Button
     Private Sub RefreshToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshToolStripMenuItem.Click
 
         Dim rect As New Rectangle
-        Dim v As Long = FindWindow("Shell_TrayWnd", Nothing)
-        GetWindowRect(v, rect)
+        Dim hwnd As Long = FindWindow("Shell_TrayWnd", Nothing)
+        GetWindowRect(hwnd, rect)
 
 
         ' Same vertical-taskbar test as in Load. Adjust is skipped then, but the form is still
@@ -792,7 +792,7 @@ Public Class Aero_Button
 
     End Sub
 
-    Private Sub AboutToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
+    Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
         About_us.Show()
         About_us.TopMost = True
         give_mem.Start()
@@ -869,14 +869,14 @@ Public Class Aero_Button
 
     'Close taskbar like manner (without showing showing desktop)
     Private Sub delay_timer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles delay_timer.Tick
-        ' Fires once per hover. It minimizes all windows with Win+M, marks ms_delay so leaving
-        ' restores them, then stops.
+        ' Fires once per hover. It minimizes all windows with Win+M, marks hover_minimized so
+        ' leaving restores them, then stops.
         Keybd_event(VK_LWIN, 0, 0, 0)
         Keybd_event(VK_M, 0, 0, 0)
         Keybd_event(VK_M, 0, KEYEVENTF_KEYUP, 0)
         Keybd_event(VK_LWIN, 0, KEYEVENTF_KEYUP, 0)
 
-        ms_delay = True
+        hover_minimized = True
         delay_timer.Stop()
         delay_timer.Enabled = False
 
